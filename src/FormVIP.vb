@@ -3,7 +3,7 @@ Imports IntraSell_Net_Base
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
-Public Class FormVIP
+Partial Public Class FormVIP
     Inherits IntraSell_Net_Base.AbstractForm
 
     Dim isell As New IntraSell_DLL.IntraSellConn
@@ -23,9 +23,8 @@ Public Class FormVIP
     ''' </summary>
     Private Sub Lade()
         Try
-            ' This replaces the BASE_URL read from VIP_api_url in FormVIP_Load. On the first call
-            ' from FormVIP_Load, CheckBoxTestSystem has not yet been restored from VIP_is_test, so
-            ' it still holds its designer value here.
+            ' This replaces the BASE_URL read from VIP_api_url in FormVIP_Load. FormVIP_Load
+            ' restores CheckBoxTestSystem from VIP_is_test before its first call.
             If CheckBoxTestSystem.Checked Then
                 BASE_URL = "http://localhost:4200"
             Else
@@ -78,10 +77,15 @@ Public Class FormVIP
                     exportAuftragListener.Init(InstanzNr, UcMqttSubscriberOrderData)
                 End If
 
+                ' Lade runs again on each save and click, so each handler is removed before it is
+                ' added and stays attached once.
+                RemoveHandler exportAuftragListener.KuechenAuftragErstellt, AddressOf KuechenAuftragErstellt
                 AddHandler exportAuftragListener.KuechenAuftragErstellt, AddressOf KuechenAuftragErstellt
 
+                RemoveHandler IntraSell_DLL.ModuleArtikel.ArtikelStammdatenGeaendert, AddressOf UploadProducts
                 AddHandler IntraSell_DLL.ModuleArtikel.ArtikelStammdatenGeaendert, AddressOf UploadProducts
 
+                RemoveHandler VIPCLient.RequestToSendOrderStatus, AddressOf SendOrderStatusForDeliveryPage
                 AddHandler VIPCLient.RequestToSendOrderStatus, AddressOf SendOrderStatusForDeliveryPage
 
 
@@ -128,11 +132,11 @@ Public Class FormVIP
                 PictureBoxLogo.ImageLocation = IntraSell_DLL.FunctionsVars.VarValue("WEBORDER_LOGO_FILENAME" & InstanzNr)
             End If
 
+            CheckBoxTestSystem.Checked = settings.ReadBoolean("VIP_is_test")
             Lade()
 
             chkNurOnlineProdukteExportieren.Checked = IntraSell_DLL.FunctionsVars.VarValue_DefaultBool("WEBORDER_NUR_ONLINE_PRODUKTE_EXPORTIEREN", True)
             CheckBoxMobileKassaAktiv.Checked = IntraSell_DLL.FunctionsVars.VarValue_DefaultBool("WEBORDER_MOBILE_KASSA_AKTIV", False)
-            CheckBoxTestSystem.Checked = settings.ReadBoolean("VIP_is_test")
             ShowInfo()
         Catch ex As Exception
             IntraSell_DLL.ModuleMessages.HandleAppError(ex)
@@ -171,7 +175,7 @@ Public Class FormVIP
             Dim folder = settings.Read("VIP_in")
             Dim response = VIPCLient.GetOrders(dateFrom, dateUntil, GetMandant(), folder)
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.Json
+            textBoxResponse.Text = response.g
         Catch ex As Exception
             IntraSell_DLL.ModuleMessages.HandleAppError(ex)
         End Try
@@ -186,7 +190,7 @@ Public Class FormVIP
             File.WriteAllText("products.csv", csv, System.Text.Encoding.UTF8)
             Dim response = VIPCLient.PostProductsCSV(GetMandant(), csv)
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.Json
+            textBoxResponse.Text = response.g
             ' The browser opens only after PostProductsCSV returned without throwing.
             Process.Start(url)
         Catch ex As Exception
@@ -256,7 +260,7 @@ Public Class FormVIP
             isell.Init(settings.Read("intrasell_daten_2_ConnectionString"))
             Dim response = VIPCLient.CreateOrUpdateRestaurant(GetMandant())
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.Json
+            textBoxResponse.Text = response.g
             Dim url = GetWebOrderBaseAdresse() & "/be/restaurant-edit/" & GetMandant()
             Process.Start(url)
         Catch ex As Exception
@@ -304,6 +308,7 @@ Public Class FormVIP
             If CheckBoxAktiv.Checked Then
                 IntraSell_DLL.FunctionsVars.SetVarValueBool("Online Bestellungen_autostart", True)
             End If
+            Lade()
         Catch ex As Exception
             IntraSell_DLL.ModuleMessages.HandleAppError(ex)
         End Try
@@ -313,7 +318,8 @@ Public Class FormVIP
         Try
             ' This reads the stored setting, not the box. On a user click WinForms raises
             ' CheckedChanged before Click, so this runs before CheckBoxAktiv_Click writes the new
-            ' value. When Lade sets Checked in code, only this event fires.
+            ' value, and CheckBoxAktiv_Click then applies it through Lade. When Lade sets Checked
+            ' in code, only this event fires.
             TimerDownloadOrders.Enabled = settings.ReadBoolean("VIPORDER_AKTIV" & InstanzNr)
 
         Catch ex As Exception
@@ -348,7 +354,7 @@ Public Class FormVIP
                                                                 ' unchanged.
                                                                 If response Is Nothing Then Return
                                                                 textBoxRequest.Text = response.Request
-                                                                textBoxResponse.Text = response.Json
+                                                                textBoxResponse.Text = response.g
                                                             End Sub)
                                                  End Sub)
             th.Start()

@@ -7,7 +7,6 @@ Module VIPCLient
     Private settings As New IntraSell_DLL.ClassSettings
     Private service_authorization_header = "<username>:<password>"
 
-    Public BASE_URL = "https://vip-service.example"
 
     ''' <summary>
     ''' Each call builds a new WebClient with Basic authorization and a JSON content type. This

@@ -14,6 +14,7 @@ Imports IntraSell_Net_Base
 Public Module VIPCLient
     Dim settings As New ClassSettings
     Public Property InstanzNr As String
+    Public BASE_URL = "https://vip-service.example"
     Dim service_authorization_header As String = "Administrator:YOUR_PASSWORD"
 
     Public Function GetVIPClient() As WebClient

@@ -1,0 +1,30 @@
+#!/usr/bin/env bash
+# Builds the program and its tests and runs the tests under Mono and Xvfb. Installs what is
+# missing first (Debian packages, the document service's npm packages) and starts the services.
+set -eo pipefail
+cd "$(dirname "$0")"
+need=()
+for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb; do
+  command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
+done
+if [ ${#need[@]} -gt 0 ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+fi
+[ -d stubs/vip-service/node_modules ] || (cd stubs/vip-service && npm ci --no-audit --no-fund)
+exec 9>/tmp/vipsync-tests.lock && flock 9
+bash stubs/services.sh
+mysql -uroot < stubs/db.sql
+dotnet build tests/VIPSync.Tests.vbproj -c Release -nologo -v q
+out=tests/bin/Release/net48
+cp stubs/settings.txt "$out/settings.txt"
+runner="$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
+rc=0
+(cd "$out" && MONO_IOMAP=all xvfb-run -a -s "-screen 0 1400x900x24" mono "$runner" VIPSync.Tests.dll -noappdomain -parallel none) | tee /tmp/vipsync-tests.out || rc=$?
+summary=$(grep -E 'Total: [0-9]+' /tmp/vipsync-tests.out | tail -1)
+total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$summary")
+failed=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$summary")
+errors=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$summary")
+skipped=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$summary")
+echo "$((${total:-0} - ${failed:-0} - ${skipped:-0})) passed, $((${failed:-0} + ${errors:-0})) failed"
+exit $rc
