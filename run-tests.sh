@@ -4,7 +4,7 @@
 set -eo pipefail
 cd "$(dirname "$0")"
 need=()
-for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb; do
+for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb openbox:openbox; do
   command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
 done
 if [ ${#need[@]} -gt 0 ]; then
@@ -20,7 +20,7 @@ out=tests/bin/Release/net48
 cp stubs/settings.txt "$out/settings.txt"
 runner="$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 rc=0
-(cd "$out" && MONO_IOMAP=all xvfb-run -a -s "-screen 0 1400x900x24" mono "$runner" VIPSync.Tests.dll -noappdomain -parallel none) | tee /tmp/vipsync-tests.out || rc=$?
+(cd "$out" && MONO_IOMAP=all xvfb-run -a -s "-screen 0 1400x900x24" bash -c 'openbox & sleep 1; mono "$0" VIPSync.Tests.dll -noappdomain -parallel none' "$runner") | tee /tmp/vipsync-tests.out || rc=$?
 summary=$(grep -E 'Total: [0-9]+' /tmp/vipsync-tests.out | tail -1)
 total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$summary")
 failed=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$summary")

@@ -49,6 +49,18 @@ Public Module App
         Main.BeginInvoke(a)
     End Sub
 
+    ''' <summary>A user's click: the tab page that holds the control is selected first.</summary>
+    Public Sub UserClick(control As Control)
+        Ui(Sub()
+               Dim page = control.Parent
+               While page IsNot Nothing AndAlso TypeOf page IsNot TabPage
+                   page = page.Parent
+               End While
+               If page IsNot Nothing Then CType(page.Parent, TabControl).SelectedTab = page
+               GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+           End Sub)
+    End Sub
+
     Public Function WaitFor(Of T)(f As Func(Of T), Optional seconds As Integer = 20) As T
         Dim until = Now.AddSeconds(seconds)
         Do
@@ -95,7 +107,7 @@ Public Module App
     Public Sub PutDoc(doc As JObject)
         Dim old = GetDoc(doc("_id").ToString)
         If old IsNot Nothing Then doc("_rev") = old("_rev")
-        Client().UploadString(Service, doc.ToString)
+        Client().UploadString(Service.TrimEnd("/"c), doc.ToString) ' POST /vip/ is the service's attachment route
     End Sub
 
     Public Function NewOrder(key As String, Optional restaurantId As String = Mandant) As JObject
@@ -132,6 +144,7 @@ Public Module App
         Private ReadOnly mqtt As New MqttClient("localhost")
 
         Public Sub New(Optional topic As String = Nothing)
+            Assert.NotNull(Main) ' the program listens before its peers speak
             mqtt.Connect("test-" & Guid.NewGuid.ToString)
             AddHandler mqtt.MqttMsgPublishReceived, Sub(s, e)
                                                         SyncLock Heard
