@@ -4,7 +4,7 @@
 set -eo pipefail
 cd "$(dirname "$0")"
 need=()
-for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb openbox:openbox; do
+for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb xauth:xauth openbox:openbox curl:curl; do
   command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
 done
 if [ ${#need[@]} -gt 0 ]; then
