@@ -2,7 +2,6 @@
 ' (table artikel) as CSV "ArtNr;Bezeichnung;Preis;MWST".
 Imports System.Globalization
 Imports System.Text
-Imports MySql.Data.MySqlClient
 
 Namespace IntraSell_Net_Base
     Public Class ExportArtikel
@@ -10,8 +9,7 @@ Namespace IntraSell_Net_Base
         Public Shared Function ExportArtikelCSV() As String
             Dim sql = "select ArtNr, Bezeichnung, Preis, MWST from artikel"
             If IntraSell_DLL.FunctionsVars.VarValue_DefaultBool("WEBORDER_NUR_ONLINE_PRODUKTE_EXPORTIEREN", True) Then sql &= " where Online=1"
-            Dim dt = IntraSell_DLL.ModuleCommons.OpenRecordsetInMemoryWithNewConnection(
-                New MySqlCommand(sql & " order by ArtNr", New MySqlConnection(IntraSell_DLL.FunctionsDB.GetConnString())))
+            Dim dt = IntraSell_DLL.ModuleCommons.OpenRecordsetInMemoryWithNewConnection(IntraSell_DLL.ModuleCommons.Command(sql & " order by ArtNr"))
             Dim csv As New StringBuilder("ArtNr;Bezeichnung;Preis;MWST" & vbCrLf)
             For Each row As DataRow In dt.Rows
                 csv.Append(String.Join(";", row.ItemArray.Select(Function(v) Convert.ToString(v, CultureInfo.InvariantCulture))) & vbCrLf)
@@ -26,14 +24,10 @@ Namespace IntraSell_Net_Base
             For Each line In csv.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(1)
                 Dim f = line.TrimEnd(vbCr(0)).Split(";"c)
                 If f.Length < 4 Then Continue For
-                Dim cmd As New MySqlCommand("insert into artikel (ArtNr, Bezeichnung, Preis, MWST) values (@ArtNr, @Bezeichnung, @Preis, @MWST) " &
+                IntraSell_DLL.ModuleCommons.RunSQL(IntraSell_DLL.ModuleCommons.Command(
+                    "insert into artikel (ArtNr, Bezeichnung, Preis, MWST) values (@p0, @p1, @p2, @p3) " &
                     "on duplicate key update Bezeichnung=values(Bezeichnung), Preis=values(Preis), MWST=values(MWST)",
-                    New MySqlConnection(IntraSell_DLL.FunctionsDB.GetConnString()))
-                cmd.Parameters.AddWithValue("@ArtNr", f(0))
-                cmd.Parameters.AddWithValue("@Bezeichnung", f(1))
-                cmd.Parameters.AddWithValue("@Preis", Number(f(2)))
-                cmd.Parameters.AddWithValue("@MWST", Number(f(3)))
-                IntraSell_DLL.ModuleCommons.RunSQL(cmd)
+                    f(0), f(1), Number(f(2)), Number(f(3))))
             Next
             IntraSell_DLL.ModuleArtikel.RaiseArtikelStammdatenGeaendert()
         End Sub
