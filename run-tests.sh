@@ -1,19 +1,11 @@
 #!/usr/bin/env bash
-# Builds the program and its tests and runs the tests under Mono and Xvfb. Installs what is
-# missing first (Debian packages, the document service's npm packages) and starts the services.
+# Builds the program and its tests and runs the tests under Mono and Xvfb. stubs/services.sh
+# installs what is missing first (Debian packages, the document service's npm packages) and starts
+# the services.
 set -eo pipefail
 cd "$(dirname "$0")"
-need=()
-for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb xauth:xauth openbox:openbox curl:curl; do
-  command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
-done
-if [ ${#need[@]} -gt 0 ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
-fi
-[ -d stubs/vip-service/node_modules ] || (cd stubs/vip-service && npm ci --no-audit --no-fund)
 exec 9>/tmp/vipsync-tests.lock && flock 9
-bash stubs/services.sh
+bash stubs/services.sh 9>&- # the services outlive the run: they must not hold its lock
 mysql -uroot < stubs/db.sql
 dotnet build tests/VIPSync.Tests.vbproj -c Release -nologo -v q
 out=tests/bin/Release/net48

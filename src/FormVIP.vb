@@ -214,7 +214,7 @@ Partial Public Class FormVIP
     End Sub
 
     Private Sub AchtungExport(ByRef Aktion As IntraSell_DLL.Aktion)
-        Dim url As String = GetWebOrderAdresse() & "/be/restaurant-edit/" & GetMandant()
+        Dim url As String = GetWebOrderBaseAdresse() & "/be/restaurant-edit/" & GetMandant()
         UploadProductsOpenUrl(url)
     End Sub
 

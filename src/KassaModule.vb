@@ -77,7 +77,7 @@ Module KassaModule
         ModuleLog.WriteLog("AbschliessenMitRechnung " & extOrderId)
         Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where woher like '%" & MySqlHelper.EscapeString(extOrderId) & "%'")
         If requestPayload("isIntraSellExport") IsNot Nothing AndAlso requestPayload("isIntraSellExport").ToString = "true" Then
-            dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(String.Concat(requestPayload("intraSellVorgangTyp"))), Val(String.Concat(requestPayload("intraSellVorgangNummer")))))
+            dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(CStr(requestPayload("intraSellVorgangTyp"))), Val(CStr(requestPayload("intraSellVorgangNummer")))))
         End If
         If dt.Rows.Count > 0 Then
             Dim typ = dt.Rows(0)("Typ")
@@ -105,7 +105,7 @@ Module KassaModule
 
         Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where woher like '%" & MySqlHelper.EscapeString(extOrderId) & "%'")
         If requestPayload("isIntraSellExport") IsNot Nothing AndAlso requestPayload("isIntraSellExport").ToString = "true" Then
-            dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(String.Concat(requestPayload("intraSellVorgangTyp"))), Val(String.Concat(requestPayload("intraSellVorgangNummer")))))
+            dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(CStr(requestPayload("intraSellVorgangTyp"))), Val(CStr(requestPayload("intraSellVorgangNummer")))))
         End If
         If dt.Rows.Count > 0 Then
             Dim typ = dt.Rows(0)("Typ")

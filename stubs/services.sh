@@ -1,10 +1,21 @@
 #!/usr/bin/env bash
-# Starts the services that the stand-ins talk to, each only when it isn't running:
+# Installs what is missing (Debian packages: Mono, the services, Xvfb and a window manager; the
+# document service's npm packages), then starts the services that the stand-ins talk to, each only
+# when it isn't running:
 # MariaDB (the host's database, loaded from db.sql when it is missing), mosquitto on
 # localhost:1883 and the order platform's document service (pouchdb-server, in memory, on
 # 127.0.0.1:4200 with the database vip). Run as root.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
+need=()
+for pair in mono:mono-complete mysqld:mariadb-server mosquitto:mosquitto xvfb-run:xvfb xauth:xauth openbox:openbox curl:curl; do
+  command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
+done
+if [ ${#need[@]} -gt 0 ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+fi
+[ -d "$here/vip-service/node_modules" ] || (cd "$here/vip-service" && npm ci --no-audit --no-fund)
 up() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 wait_for() { for _ in $(seq 1 60); do up "$1" && return 0; sleep 0.5; done; echo "port $1 did not open" >&2; return 1; }
 
@@ -20,7 +31,6 @@ if ! up 1883; then
 fi
 
 if ! up 4200; then
-  [ -d "$here/vip-service/node_modules" ] || (cd "$here/vip-service" && npm ci --no-audit --no-fund >/dev/null)
   scratch=$(mktemp -d)
   cp "$here/vip-service/config.json" "$scratch/"
   (cd "$scratch" && nohup "$here/vip-service/node_modules/.bin/pouchdb-server" --in-memory \

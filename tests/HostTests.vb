@@ -170,6 +170,24 @@ Public Class HostTests
     End Sub
 
     <Fact>
+    Public Sub TillClosesAnExportedHostOrder()
+        Dim form = Main
+        ' A host order of its own, exported like AU 5 (the other tests export AU 5 themselves)
+        Dim nummer = CInt(Sql("select max(Nummer) + 1 from buchVorgang where Typ='AU'").Rows(0)(0))
+        Sql("insert into buchVorgang (Typ, Nummer, AdrNr, TransportMethode, SummeBrutto) select Typ, @p0, AdrNr, TransportMethode, SummeBrutto from buchVorgang where Typ='AU' and Nummer=5", nummer)
+        Dim exported = "{""orderKey"":""" & Mandant & ":AU" & nummer & """,""isIntraSellExport"":""true"",""intraSellVorgangTyp"":""AU"",""intraSellVorgangNummer"":" & nummer & "}"
+        Dim orders = Sql("select count(*) from buchVorgang").Rows(0)(0)
+        Using host As New HostCommands()
+            Dim till As New Peer()
+            till.Publish(Mandant & "/invoice/create-invoice", exported)
+            till.Publish(Mandant & "/invoice/close-order-alreadypaid", exported)
+            Assert.Equal(nummer, host.Find(IntraSellCommands.VorgangAbgeschlossen, "AU")?.Nummer)
+            Assert.Equal(nummer, host.Find(IntraSellCommands.VorgangAbgerechnet, "AU")?.Nummer)
+        End Using
+        Assert.Equal(orders, Sql("select count(*) from buchVorgang").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub ConvertGivesPlatformHostAndKitchenIds()
         Dim form = Main
         Dim convert As New VIPSync.ConvertVorgangToVIPOrder("")

@@ -67,7 +67,7 @@ Namespace IntraSell_Net_Base
     Public Class QRCodeUtil
         Public Function RenderQrCode(text As String) As Bitmap
             Dim data = New QRCodeGenerator().CreateQrCode(text, QRCodeGenerator.ECCLevel.Q)
-            Return New QRCode(data).GetGraphic(10)
+            Return New QRCode(data).GetGraphic(5)
         End Function
     End Class
 End Namespace
