@@ -7,7 +7,7 @@ Imports Newtonsoft.Json.Linq
 Public Class ExportAuftragListener
     Private vorgang As New IntraSellVorgang
     Private Shared InitDone As Boolean = False
-    Private AlreadyExportedOrders As New Dictionary(Of String, IntraSellVorgangCommand)
+    Private AlreadyExportedOrders As New Collections.Concurrent.ConcurrentDictionary(Of String, IntraSellVorgangCommand) ' each command runs on its own thread
 
     Public Property InstanzNr As String
     Public Sub Init(_instanzNr As String, UcMqttSubscriber1 As ucMqttSubscriber)
@@ -100,10 +100,9 @@ Public Class ExportAuftragListener
             End If
             If Export = True Then
                 Dim _key = cmd.Serialize
-                If AlreadyExportedOrders.Keys.Contains(_key) Then
+                If Not AlreadyExportedOrders.TryAdd(_key, cmd) Then
                     ModuleLog.WriteLog("VIPSync:ExportAuftragListener:Order already exported" & _key)
                 Else
-                    AlreadyExportedOrders.Add(_key, cmd)
 
                     Dim CurrentDB = New MySqlConnection
                     CurrentDB.ConnectionString = FunctionsDB.CurrentDB.ConnectionString

@@ -23,12 +23,12 @@ Partial Public Class FormVIP
     ''' </summary>
     Private Sub Lade()
         Try
-            ' This replaces the BASE_URL read from VIP_api_url in FormVIP_Load. FormVIP_Load
-            ' restores CheckBoxTestSystem from VIP_is_test before its first call.
+            ' The test system replaces the API URL (VIP_api_url, shown in TextBoxAPIURL).
+            ' FormVIP_Load restores CheckBoxTestSystem from VIP_is_test before its first call.
             If CheckBoxTestSystem.Checked Then
                 BASE_URL = "http://localhost:4200"
             Else
-                BASE_URL = "https://weborder.pro"
+                BASE_URL = TextBoxAPIURL.Text
             End If
             Dim mandant = GetMandant()
             TextBoxRestaurantId.Text = mandant
@@ -296,9 +296,8 @@ Partial Public Class FormVIP
                 settings.WriteBoolean("VIP_aktiv", CheckBoxAktiv.Checked)
             End If
             IntraSell_DLL.FunctionsVars.SetVarValueBool("VIPORDER_AKTIV" & InstanzNr, CheckBoxAktiv.Checked)
-            ' Both the unsuffixed key and the instance key are written. Toggling on instance 2 or
-            ' 3 therefore also sets the main instance's "VIPORDER_AKTIV".
-            settings.WriteBoolean("VIPORDER_AKTIV", CheckBoxAktiv.Checked)
+            ' Only the main instance writes the unsuffixed key; instances 2 and 3 write their own.
+            If InstanzNr = "" Then settings.WriteBoolean("VIPORDER_AKTIV", CheckBoxAktiv.Checked)
             settings.WriteBoolean("VIPORDER_AKTIV" & InstanzNr, CheckBoxAktiv.Checked)
 
             ' Both autostart names follow the box. "Online Bestellungen_autostart" is only
@@ -616,7 +615,7 @@ Partial Public Class FormVIP
         Try
             VIPCLient.InitialisiereIntraSellMitRestaurant()
         Catch ex As Exception
-
+            IntraSell_DLL.ModuleMessages.HandleAppError(ex)
         End Try
 
     End Sub

@@ -70,12 +70,12 @@ Module KassaModule
         ModuleGlobal.RequestCommandDirekt(cmd)
     End Sub
 
-    Friend Sub AbschliessenMitRechnung(command As String)
+    Friend Sub AbschliessenMitRechnung(command As String, Optional anlegen As Boolean = True)
         ModuleLog.WriteLog("AbschliessenMitRechnung")
         Dim requestPayload As JObject = JsonConvert.DeserializeObject(command)
         Dim extOrderId = requestPayload("orderKey").ToString
         ModuleLog.WriteLog("AbschliessenMitRechnung " & extOrderId)
-        Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where woher like '%" & MySqlHelper.EscapeString(extOrderId) & "%'")
+        Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where trim(leading '_' from substring_index(woher, ':', -1)) = '" & MySqlHelper.EscapeString(extOrderId) & "'")
         If requestPayload("isIntraSellExport") IsNot Nothing AndAlso requestPayload("isIntraSellExport").ToString = "true" Then
             dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(CStr(requestPayload("intraSellVorgangTyp"))), Val(CStr(requestPayload("intraSellVorgangNummer")))))
         End If
@@ -84,17 +84,18 @@ Module KassaModule
             Dim nummer = CType(dt.Rows(0)("Nummer"), Integer)
             Dim cmd = New IntraSellVorgangCommand
             cmd.command = IntraSellCommands.VorgangAbgeschlossen
-            cmd.Typ = "AU"
+            cmd.Typ = typ
             cmd.Nummer = nummer
             ModuleGlobal.RequestCommand(cmd)
         Else
             ModuleLog.WriteLog($"Auftrag mit Woher={extOrderId} nicht gefunden!")
+            If Not anlegen Then Return
             Dim VIP_inDir = ModuleWeborder.settings.Read("VIP_in")
             'Ok-Dir festlegen
             Dim VIP_okDir = VIP_inDir.Replace("\in\", "\ok\")
             Dim vorgangFilename As String = ExtractOrders.ConvertOneOrder(VIP_okDir, command)
             Dim vorgang = ExtractVorgangTConnect.CreateAuftrag(vorgangFilename, TConnectSync.Systems.VIP.ToString)
-            AbschliessenMitRechnung(command)
+            AbschliessenMitRechnung(command, False)
         End If
     End Sub
 
@@ -103,7 +104,7 @@ Module KassaModule
         Dim extOrderId = requestPayload("orderKey").ToString
         ModuleLog.WriteLog("AbschliessenOhneRechnung " & extOrderId)
 
-        Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where woher like '%" & MySqlHelper.EscapeString(extOrderId) & "%'")
+        Dim dt = ModuleCommons.OpenRecordsetInMemory("select Typ, Nummer from buchVorgang where trim(leading '_' from substring_index(woher, ':', -1)) = '" & MySqlHelper.EscapeString(extOrderId) & "'")
         If requestPayload("isIntraSellExport") IsNot Nothing AndAlso requestPayload("isIntraSellExport").ToString = "true" Then
             dt = ModuleCommons.OpenRecordsetInMemory(String.Format("select Typ, Nummer from buchVorgang where typ='{0}' and Nummer={1}", MySqlHelper.EscapeString(CStr(requestPayload("intraSellVorgangTyp"))), Val(CStr(requestPayload("intraSellVorgangNummer")))))
         End If
@@ -112,7 +113,7 @@ Module KassaModule
             Dim nummer = CType(dt.Rows(0)("Nummer"), Integer)
             Dim cmd = New IntraSellVorgangCommand
             cmd.command = IntraSellCommands.VorgangAbgerechnet
-            cmd.Typ = "AU"
+            cmd.Typ = typ
             cmd.Nummer = nummer
             ModuleGlobal.RequestCommand(cmd)
         Else

@@ -5,8 +5,9 @@ Module MQTT
     Public MQTT_BROKER_ADDRESS As String = "mqtt.example"
 
     Public Function CreateClient(topic As String) As MqttClient
+        Dim client As MqttClient = Nothing
         Try
-            Dim client As MqttClient = New MqttClient(MQTT_BROKER_ADDRESS)
+            client = New MqttClient(MQTT_BROKER_ADDRESS)
 
             ' A new GUID per call stops two clients sharing an id, which would make the broker
             ' drop the older one.
@@ -17,6 +18,7 @@ Module MQTT
             Return client
         Catch ex As Exception 'if there is an error or the connection fails
             Debug.WriteLine("Error in Subscribe" & ex.ToString) 'write the error to the debug output
+            If client IsNot Nothing AndAlso client.IsConnected Then client.Disconnect()
         End Try
         ' Any failure returns Nothing, so callers must check.
         Return Nothing

@@ -95,8 +95,8 @@ Module VIPCLient
         </a>.Value
 
         ' The same format is used for both bounds, so the query compares like with like.
-        body = body.Replace("$orderDateFrom", dateFrom.ToString("yyyy-MM-ddTHH:mm:ssZ"))
-        body = body.Replace("$orderDateTo", datoTo.ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        body = body.Replace("$orderDateFrom", dateFrom.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        body = body.Replace("$orderDateTo", datoTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
         body = body.Replace("$restaurantId", restaurantId)
         Dim res = client.UploadString(url, body)
         Debug.Print("Got " & res)
@@ -135,7 +135,7 @@ Module VIPCLient
         If ts > 0 Then
             dateNow = dateNow.AddMinutes(ts)
         End If
-        order("confirmedDeliveryTime") = dateNow.ToString("yyyy-MM-ddTHH:mm:ssZ")
+        order("confirmedDeliveryTime") = dateNow.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ")
 
         Dim res As String = client.UploadString(url, order.ToString)
         Return New Response(order.ToString, res)
@@ -208,7 +208,6 @@ Module VIPCLient
         Dim data = Newtonsoft.Json.JsonConvert.DeserializeObject(res)
         Dim jobj As JObject = data
         productsCSV = jobj
-        productsCSV = atob(productsCSV)
         Return New Response(url, res)
     End Function
 

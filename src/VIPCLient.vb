@@ -15,7 +15,7 @@ Public Module VIPCLient
     Dim settings As New ClassSettings
     Public Property InstanzNr As String
     Public BASE_URL = "https://vip-service.example"
-    Dim service_authorization_header As String = "Administrator:YOUR_PASSWORD"
+    Dim service_authorization_header As String = settings.Read("VIP_service_authorization")
 
     Public Function GetVIPClient() As WebClient
         Dim client As WebClient = New WebClient()
@@ -115,8 +115,8 @@ Public Module VIPCLient
         Dim sel As String = xsel.Value
         ' The placeholders are plain text replacements. The values are inserted unescaped into the
         ' JSON string literals.
-        sel = sel.Replace("$orderDateFrom", dateFrom.ToString("yyyy-MM-ddTHH:mm:ssZ"))
-        sel = sel.Replace("$orderDateTo", datoTo.ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        sel = sel.Replace("$orderDateFrom", dateFrom.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        sel = sel.Replace("$orderDateTo", datoTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
         sel = sel.Replace("$restaurantId", restaurantId)
 
         Dim s As String = client.UploadString(url, sel)
@@ -142,6 +142,8 @@ Public Module VIPCLient
         Dim client As WebClient = GetVIPClient()
         Dim restaurantId As String = settings.Read("VIP_restaurant_id" & InstanzNr)
         Dim obj As JObject = GetOrderObject(restaurantId, orderKey)
+        ' Nothing means no order matched orderKey for this restaurant.
+        If obj Is Nothing Then Return Nothing
         Dim url As String = BASE_URL & "/vip?conflicts=true"
 
         Dim minuten As Integer = 0
@@ -155,7 +157,7 @@ Public Module VIPCLient
         If minuten > 0 Then
             Dim deliveryTime As Date = Now
             deliveryTime = deliveryTime.AddMinutes(minuten)
-            obj("confirmedDeliveryTime") = deliveryTime.ToString("yyyy-MM-ddTHH:mm:ssZ")
+            obj("confirmedDeliveryTime") = deliveryTime.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ")
             MsgBoxSendStatus = "Dauer " & minuten & " Min."
         End If
         If status IsNot Nothing Then
@@ -274,7 +276,6 @@ Public Module VIPCLient
         Dim obj As JObject = JsonConvert.DeserializeObject(s)
 
         productsCSV = obj.ToString
-        productsCSV = atob(productsCSV)
 
         Return New Response(url, s)
     End Function
@@ -465,19 +466,19 @@ Public Module VIPCLient
               "_id": "tables:$restaurantId",
               "class": "tables",
               "restaurantId": "$restaurantId",
-              "tables": [$tables]
+              "tables": $tables
              }</a>
         s = xml.Value
 
-        Dim tables As String = ""
+        Dim tables As String = TablesFromIntrasell()
 
         Try
             Dim obj = GetRestaurantObject("tables:" + restaurantId)
-            obj("tables") = FunctionsVars.VarValue("Firma")
+            obj("tables") = CType(JsonConvert.DeserializeObject(tables), JArray)
             s = obj.ToString
         Catch ex As Exception
-            ' "$restaurantId" occurs twice, in "_id" and "restaurantId". An empty tables string
-            ' yields "tables": [].
+            ' "$restaurantId" occurs twice, in "_id" and "restaurantId". Without tables the list
+            ' is "tables": [].
             s = s.Replace("$restaurantId", restaurantId)
             s = s.Replace("$tables", tables)
         End Try

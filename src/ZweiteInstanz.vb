@@ -8,7 +8,7 @@ Module ZweiteInstanz
         ' Set before the form is created, so code in the new form that calls ResolveInstanzNr
         ' already sees this exe path.
         Environment.SetEnvironmentVariable("LADE_PLUGIN_EXE", exe)
-        Dim executableName As String = System.IO.Path.GetFileName(exe)
+        Dim executableName As String = System.IO.Path.GetFullPath(exe)
 
         ' Lade das Plugin aus der Assembly
         Dim pluginAssembly = Assembly.LoadFrom(executableName)

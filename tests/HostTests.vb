@@ -76,6 +76,7 @@ Public Class HostTests
     Public Sub VipOrdersAndRepeatedCommandsAreNotExportedAgain()
         Dim form = Main
         Dim kitchen As New Peer(Mandant & "/orders-kueche")
+        UserClick(form.ButtonSave) ' Lade once more: the kitchen still hears each export once
         Forget(Mandant & ":AU5")
         Forget(Key)
         RequestCommand(New IntraSellVorgangCommand With {.command = IntraSellCommands.VorgangBestaetigen, .Typ = "AU", .Nummer = 5})
@@ -159,7 +160,7 @@ Public Class HostTests
     <Fact>
     Public Sub TillCreateInvoiceCreatesAMissingOrderFirst()
         Dim form = Main
-        Dim newKey = "HT" & Now.ToString("HHmmssfff")
+        Dim newKey = "XU2Z" ' a part of AU 4's key (VIP:orderid:_VXU2ZT) is another order
         Using host As New HostCommands()
             Call New Peer().Publish(Mandant & "/invoice/create-invoice", NewOrder(newKey).ToString)
             Dim nummer = WaitFor(Function() Sql("select Nummer from buchVorgang where Typ='AU' and Woher=@p0", "VIP:orderid:" & newKey).Rows(0)(0))
@@ -185,6 +186,25 @@ Public Class HostTests
             Assert.Equal(nummer, host.Find(IntraSellCommands.VorgangAbgerechnet, "AU")?.Nummer)
         End Using
         Assert.Equal(orders, Sql("select count(*) from buchVorgang").Rows(0)(0))
+
+        ' The found record keeps its type: invoice AR 1
+        Dim invoice = "{""orderKey"":""AR1"",""isIntraSellExport"":""true"",""intraSellVorgangTyp"":""AR"",""intraSellVorgangNummer"":1}"
+        Using host As New HostCommands()
+            Dim till As New Peer()
+            till.Publish(Mandant & "/invoice/create-invoice", invoice)
+            till.Publish(Mandant & "/invoice/close-order-alreadypaid", invoice)
+            Assert.Equal(1, host.Find(IntraSellCommands.VorgangAbgeschlossen, "AR")?.Nummer)
+            Assert.Equal(1, host.Find(IntraSellCommands.VorgangAbgerechnet, "AR")?.Nummer)
+        End Using
+
+        ' An exported order that the host doesn't hold is created once, and no more
+        Dim missing = NewOrder("GONE" & nummer)
+        missing("isIntraSellExport") = "true"
+        missing("intraSellVorgangTyp") = "AU"
+        missing("intraSellVorgangNummer") = nummer + 1000
+        Call New Peer().Publish(Mandant & "/invoice/create-invoice", missing.ToString)
+        Thread.Sleep(3000)
+        Assert.Equal(1L, CLng(Sql("select count(*) from buchVorgang where Woher=@p0", "VIP:orderid:GONE" & nummer).Rows(0)(0)))
     End Sub
 
     <Fact>

@@ -31,6 +31,16 @@ Public Class WindowTests
         Finally
             UserClick(Main.CheckBoxAktiv)
         End Try
+        ' Instance 2 unticks its own flag, not the main instance's
+        Ui(Sub() Main.InstanzNr = "2")
+        Try
+            UserClick(Main.CheckBoxAktiv)
+            Assert.False(settings.ReadBoolean("VIPORDER_AKTIV2"))
+            Assert.True(settings.ReadBoolean("VIPORDER_AKTIV"))
+        Finally
+            Ui(Sub() Main.InstanzNr = "")
+            UserClick(Main.CheckBoxAktiv)
+        End Try
         Assert.True(settings.ReadBoolean("VIPORDER_AKTIV") AndAlso FunctionsVars.VarValueBool("VIP Order_autostart"))
         Assert.True(Ui(Function() Main.TimerDownloadOrders.Enabled))
         till.Publish(Mandant & "/invoice/ping", "")
