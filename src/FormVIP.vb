@@ -175,7 +175,7 @@ Partial Public Class FormVIP
             Dim folder = settings.Read("VIP_in")
             Dim response = VIPCLient.GetOrders(dateFrom, dateUntil, GetMandant(), folder)
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.g
+            textBoxResponse.Text = response.ResponseText
         Catch ex As Exception
             IntraSell_DLL.ModuleMessages.HandleAppError(ex)
         End Try
@@ -190,7 +190,7 @@ Partial Public Class FormVIP
             File.WriteAllText("products.csv", csv, System.Text.Encoding.UTF8)
             Dim response = VIPCLient.PostProductsCSV(GetMandant(), csv)
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.g
+            textBoxResponse.Text = response.ResponseText
             ' The browser opens only after PostProductsCSV returned without throwing.
             Process.Start(url)
         Catch ex As Exception
@@ -260,7 +260,7 @@ Partial Public Class FormVIP
             isell.Init(settings.Read("intrasell_daten_2_ConnectionString"))
             Dim response = VIPCLient.CreateOrUpdateRestaurant(GetMandant())
             textBoxRequest.Text = response.Request
-            textBoxResponse.Text = response.g
+            textBoxResponse.Text = response.ResponseText
             Dim url = GetWebOrderBaseAdresse() & "/be/restaurant-edit/" & GetMandant()
             Process.Start(url)
         Catch ex As Exception
@@ -353,7 +353,7 @@ Partial Public Class FormVIP
                                                                 ' unchanged.
                                                                 If response Is Nothing Then Return
                                                                 textBoxRequest.Text = response.Request
-                                                                textBoxResponse.Text = response.g
+                                                                textBoxResponse.Text = response.ResponseText
                                                             End Sub)
                                                  End Sub)
             th.Start()

@@ -3,7 +3,7 @@ Imports Newtonsoft.Json.Linq
 Public Class Response
 
     Public Request As String
-    Public g As String
+    Public ResponseText As String
     Public ResponseObject As JObject
 
     ''' <summary>
@@ -12,11 +12,11 @@ Public Class Response
     ''' </summary>
     Sub New(request As String, response As String)
         Me.Request = request
-        Me.g = response
+        Me.ResponseText = response
     End Sub
     Sub New(request As String, response As String, responseObject As JObject)
         Me.Request = request
-        Me.g = response
+        Me.ResponseText = response
         Me.ResponseObject = responseObject
     End Sub
 End Class

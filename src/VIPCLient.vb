@@ -237,7 +237,7 @@ Public Module VIPCLient
 
     Public Function GetOrderObject(restaurantId As String, orderKey As String) As JObject
         Dim r As Response = GetOrder(restaurantId, orderKey)
-        Dim obj As JObject = JsonConvert.DeserializeObject(r.g)
+        Dim obj As JObject = JsonConvert.DeserializeObject(r.ResponseText)
 
         ' An empty "docs" array gives Nothing. When several orders match, only the first is used.
         If obj("docs").Count() = 0 Then
@@ -286,7 +286,7 @@ Public Module VIPCLient
     ''' </summary>
     Public Function GetProductsCSV(restaurantId As String) As JObject
         Dim r As Response = GetProductsCSV(CStr(restaurantId), Nothing)
-        Dim obj As JObject = JsonConvert.DeserializeObject(r.g)
+        Dim obj As JObject = JsonConvert.DeserializeObject(r.ResponseText)
         Return obj
     End Function
 
@@ -332,7 +332,7 @@ Public Module VIPCLient
 
     Public Function GetRestaurantObject(restaurantId As String) As JObject
         Dim r As Response = GetDoc(restaurantId)
-        Dim obj As JObject = JsonConvert.DeserializeObject(r.g)
+        Dim obj As JObject = JsonConvert.DeserializeObject(r.ResponseText)
         Return obj
     End Function
 
