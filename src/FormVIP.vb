@@ -26,7 +26,7 @@ Partial Public Class FormVIP
             ' The test system replaces the API URL (VIP_api_url, shown in TextBoxAPIURL).
             ' FormVIP_Load restores CheckBoxTestSystem from VIP_is_test before its first call.
             If CheckBoxTestSystem.Checked Then
-                BASE_URL = "http://localhost:4200"
+                BASE_URL = BASE_URL_TEST
             Else
                 BASE_URL = TextBoxAPIURL.Text
             End If
@@ -122,7 +122,7 @@ Partial Public Class FormVIP
 
             ' A missing or empty VIP_api_url falls back to the production address. A stored value
             ' using the replaced host gets the production host instead.
-            If BASE_URL Is Nothing OrElse BASE_URL = "" Then BASE_URL = "https://weborder.pro"
+            If BASE_URL Is Nothing OrElse BASE_URL = "" Then BASE_URL = BASE_URL_LIVE
             BASE_URL = BASE_URL.Replace("vip-pizza.at", "weborder.pro")
             TextBoxAPIURL.Text = BASE_URL
             TextBoxEmail.Text = IntraSell_DLL.FunctionsVars.VarValue_Default("Firma_Email", "office@...")
