@@ -10,7 +10,7 @@ Public Class ExportAuftragListener
     Private AlreadyExportedOrders As New Collections.Concurrent.ConcurrentDictionary(Of String, IntraSellVorgangCommand) ' each command runs on its own thread
 
     Public Property InstanzNr As String
-    Public Sub Init(_instanzNr As String, UcMqttSubscriber1 As ucMqttSubscriber)
+    Public Sub Init(_instanzNr As String, UcMqttSubscriberOrderData As ucMqttSubscriber)
         Try
 
             ModuleLog.WriteLog("VIPSync: ExportAuftragListener Init")
@@ -19,7 +19,7 @@ Public Class ExportAuftragListener
             vorgang.Init(FunctionsDB.GetConnString())
 
             AddHandler ModuleGlobal.CommandRequestEvent, AddressOf Me.CommandRequestHandler
-            Me.UcMqttSubscriber1 = UcMqttSubscriber1
+            Me.UcMqttSubscriberOrderData = UcMqttSubscriberOrderData
 
             InitDone = True
         Catch ex As Exception
@@ -53,10 +53,10 @@ Public Class ExportAuftragListener
             ModuleMessages.HandleAppError(ex, Nothing, False)
         End Try
     End Sub
-    Dim UcMqttSubscriber1 As ucMqttSubscriber
+    Dim UcMqttSubscriberOrderData As ucMqttSubscriber
     Private Sub ExportRechnung(cmd As IntraSellVorgangSigniertCommand)
         ModuleLog.WriteLog("VIPSync:ExportAuftragListener:ExportRechnung cmd: " & cmd.Serialize)
-        If UcMqttSubscriber1 IsNot Nothing Then
+        If UcMqttSubscriberOrderData IsNot Nothing Then
             Dim VIPRestaurantID As String = ModuleWeborder.settings.Read("VIP_restaurant_id" & InstanzNr)
             Dim topic As String = VIPRestaurantID & "/invoice/created"
 
@@ -70,7 +70,7 @@ Public Class ExportAuftragListener
             End If
 
             Dim msg = order.ToString
-            UcMqttSubscriber1.SendMessage(topic, msg)
+            UcMqttSubscriberOrderData.SendMessage(topic, msg)
         End If
     End Sub
 

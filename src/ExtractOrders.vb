@@ -30,9 +30,9 @@ Public Class ExtractOrders
 
             Dim obj As JObject = CType(Newtonsoft.Json.JsonConvert.DeserializeObject(json), JObject)
 
-            Dim ability As JToken = obj.Item("docs")
+            Dim docs As JToken = obj.Item("docs")
             ' A missing "docs" key yields Nothing here, which throws and ends up in the catch.
-            For Each m In ability
+            For Each m In docs
 
                 lines.Add(converter.ConvertOrder(targetFolder, CType(m, JObject), Systems.OnlineEssen))
 

@@ -458,8 +458,8 @@ Partial Public Class FormVIP
         End Try
     End Sub
 
-    Private Sub UcMqttSubscriber1_NewOrderDetected(topic As String, command As String) Handles UcMqttSubscriberOrderData.NewCommandDetected
-        IntraSell_DLL.ModuleLog.WriteLog("UcMqttSubscriber1_NewOrderDetected " & command)
+    Private Sub UcMqttSubscriberOrderData_NewCommandDetected(topic As String, command As String) Handles UcMqttSubscriberOrderData.NewCommandDetected
+        IntraSell_DLL.ModuleLog.WriteLog("UcMqttSubscriberOrderData_NewCommandDetected " & command)
         Dim folder = settings.Read("VIP_in")
         Dim o As New ExtractOrders()
         o.ConvertOneOrder(folder, command)

@@ -14,9 +14,9 @@ Public Class FormVerbindeKassaMobile
 
         Dim strMessage As String
         strMessage = ModuleWeborder.GetWebOrderKassaAddresse()
-        Dim strImage = qrGenerator.RenderQrCode(strMessage)
+        Dim qrCodeImage = qrGenerator.RenderQrCode(strMessage)
 
-        PictureBoxQRCode.BackgroundImage = strImage
+        PictureBoxQRCode.BackgroundImage = qrCodeImage
         ' Center does not scale, so an image larger than the box is clipped.
         PictureBoxQRCode.BackgroundImageLayout = ImageLayout.Center
 

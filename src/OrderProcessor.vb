@@ -12,13 +12,13 @@ Class OrderProcessor
         Try
             ModuleLog.WriteLog("VIP Order: Prüfe für neue Orders.")
 
-            Dim restautant_group As String = settings.Read("VIP_in")
+            Dim folder As String = settings.Read("VIP_in")
 
             ' InstanzNr suffixes the key, e.g. "2" reads VIP_restaurant_id2; VIP_in is shared by
             ' all instances.
             Dim restaurant_id As Object = settings.Read("VIP_restaurant_id" & InstanzNr)
             ' The window spans 24 hours, from 12 hours before now to 12 hours after.
-            Dim response = VIPCLient.GetOrders(DateTime.Now.AddHours(-12), DateTime.Now.AddHours(12), CStr(restaurant_id), restautant_group)
+            Dim response = VIPCLient.GetOrders(DateTime.Now.AddHours(-12), DateTime.Now.AddHours(12), CStr(restaurant_id), folder)
             Return response
         Catch ex As Exception
             ModuleLog.WriteLog("VIP Order: Fehler in OrdersImport " & ex.Message)

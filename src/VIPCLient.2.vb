@@ -53,7 +53,7 @@ Module VIPCLient
     ''' only orders with payment method Bar or Bankomat, or with payment status Bezahlt, are
     ''' returned.
     ''' </summary>
-    Public Function GetOrders(dateFrom As Date, datoTo As Date, restaurantId As String, targetFolder As String) As VIPSync.Response
+    Public Function GetOrders(dateFrom As Date, dateTo As Date, restaurantId As String, targetFolder As String) As VIPSync.Response
         Dim url = BASE_URL & "/vip/_find"
         Dim client = GetVIPClient()
 
@@ -96,7 +96,7 @@ Module VIPCLient
 
         ' The same format is used for both bounds, so the query compares like with like.
         body = body.Replace("$orderDateFrom", dateFrom.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
-        body = body.Replace("$orderDateTo", datoTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        body = body.Replace("$orderDateTo", dateTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
         body = body.Replace("$restaurantId", restaurantId)
         Dim res = client.UploadString(url, body)
         Debug.Print("Got " & res)

@@ -51,7 +51,7 @@ Public Module VIPCLient
         Return New Response(url, s)
     End Function
 
-    Public Function GetOrders(dateFrom As Date, datoTo As Date, restaurantId As String, targetFolder As String) As Response
+    Public Function GetOrders(dateFrom As Date, dateTo As Date, restaurantId As String, targetFolder As String) As Response
         Dim url As String = BASE_URL & "/vip/_find"
         Dim client As WebClient = GetVIPClient()
 
@@ -116,7 +116,7 @@ Public Module VIPCLient
         ' The placeholders are plain text replacements. The values are inserted unescaped into the
         ' JSON string literals.
         sel = sel.Replace("$orderDateFrom", dateFrom.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
-        sel = sel.Replace("$orderDateTo", datoTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
+        sel = sel.Replace("$orderDateTo", dateTo.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ"))
         sel = sel.Replace("$restaurantId", restaurantId)
 
         Dim s As String = client.UploadString(url, sel)
@@ -152,13 +152,13 @@ Public Module VIPCLient
         ' minutes and the text "Dauer 30 Min.".
         Integer.TryParse(info, minuten)
 
-        Dim MsgBoxSendStatus As String = info
+        Dim statusText As String = info
 
         If minuten > 0 Then
             Dim deliveryTime As Date = Now
             deliveryTime = deliveryTime.AddMinutes(minuten)
             obj("confirmedDeliveryTime") = deliveryTime.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ")
-            MsgBoxSendStatus = "Dauer " & minuten & " Min."
+            statusText = "Dauer " & minuten & " Min."
         End If
         If status IsNot Nothing Then
             obj("status") = status
@@ -170,7 +170,7 @@ Public Module VIPCLient
         Dim s As String = client.UploadString(url, obj.ToString)
 
         ' inform page
-        SendOrderStatusForOrderDeliveryPage(obj("_id").ToString, MsgBoxSendStatus, status)
+        SendOrderStatusForOrderDeliveryPage(obj("_id").ToString, statusText, status)
 
         Return New Response(obj.ToString, s)
     End Function

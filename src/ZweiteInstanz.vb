@@ -21,13 +21,13 @@ Module ZweiteInstanz
     End Function
 
     Friend Function ResolveInstanzNr() As String
-        Dim scExe As String = Environment.GetEnvironmentVariable("LADE_PLUGIN_EXE")
+        Dim pluginExe As String = Environment.GetEnvironmentVariable("LADE_PLUGIN_EXE")
 
-        If Not String.IsNullOrEmpty(scExe) Then
+        If Not String.IsNullOrEmpty(pluginExe) Then
             ' This is a case-insensitive substring match on the whole path.
-            If scExe.ToLower().Contains("vipsync2.exe") Then
+            If pluginExe.ToLower().Contains("vipsync2.exe") Then
                 Return "2" ' Rückgabe der Tochterinstanz-Kennung
-            ElseIf scExe.ToLower().Contains("vipsync3.exe") Then
+            ElseIf pluginExe.ToLower().Contains("vipsync3.exe") Then
                 Return "3" ' Rückgabe der Tochterinstanz-Kennung
             End If
         End If
