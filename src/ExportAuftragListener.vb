@@ -77,8 +77,7 @@ Public Class ExportAuftragListener
     Private Sub ExportOrder(cmd As IntraSellVorgangCommand)
         ModuleLog.WriteDebug("VIPSync:ExportAuftragListener:ExportOrder cmd: " & cmd.Serialize)
         Try
-            Dim Export = False
-            Export = (cmd.Typ = "AU" AndAlso (cmd.command = IntraSellCommands.VorgangAbgeschlossen OrElse cmd.command = IntraSellCommands.VorgangAbgerechnet OrElse cmd.command = IntraSellCommands.VorgangBestaetigen))
+            Dim Export = (cmd.Typ = "AU" AndAlso (cmd.command = IntraSellCommands.VorgangAbgeschlossen OrElse cmd.command = IntraSellCommands.VorgangAbgerechnet OrElse cmd.command = IntraSellCommands.VorgangBestaetigen))
             If cmd.Typ = "KU" Then Export = True
 
             If TypeOf cmd Is IntraSellVorgangStatusCommand AndAlso cmd.Typ = "AU" Then

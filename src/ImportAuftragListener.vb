@@ -27,15 +27,15 @@ Public Class ImportAuftragListener
                 Dim Info As String = Nothing
                 Dim Status As String = Nothing
                 If TypeOf cmd Is IntraSellVorgangInfoCommand Then
-                    Typ = (CType(cmd, IntraSellVorgangInfoCommand)).Typ
-                    Nummer = (CType(cmd, IntraSellVorgangInfoCommand)).Nummer
-                    Info = (CType(cmd, IntraSellVorgangInfoCommand)).Info
+                    Typ = CType(cmd, IntraSellVorgangInfoCommand).Typ
+                    Nummer = CType(cmd, IntraSellVorgangInfoCommand).Nummer
+                    Info = CType(cmd, IntraSellVorgangInfoCommand).Info
                 End If
                 If TypeOf cmd Is IntraSellVorgangStatusCommand Then
-                    Typ = (CType(cmd, IntraSellVorgangStatusCommand)).Typ
-                    Nummer = (CType(cmd, IntraSellVorgangStatusCommand)).Nummer
-                    Info = (CType(cmd, IntraSellVorgangStatusCommand)).Status
-                    Status = (CType(cmd, IntraSellVorgangStatusCommand)).Status
+                    Typ = CType(cmd, IntraSellVorgangStatusCommand).Typ
+                    Nummer = CType(cmd, IntraSellVorgangStatusCommand).Nummer
+                    Info = CType(cmd, IntraSellVorgangStatusCommand).Status
+                    Status = CType(cmd, IntraSellVorgangStatusCommand).Status
                 End If
 
                 If Typ IsNot Nothing AndAlso Nummer <> Nothing AndAlso Info IsNot Nothing Then

@@ -94,7 +94,7 @@ Module KassaModule
             'Ok-Dir festlegen
             Dim VIP_okDir = VIP_inDir.Replace("\in\", "\ok\")
             Dim vorgangFilename As String = ExtractOrders.ConvertOneOrder(VIP_okDir, command)
-            Dim vorgang = ExtractVorgangTConnect.CreateAuftrag(vorgangFilename, TConnectSync.Systems.VIP.ToString)
+            ExtractVorgangTConnect.CreateAuftrag(vorgangFilename, TConnectSync.Systems.VIP.ToString)
             AbschliessenMitRechnung(command, False)
         End If
     End Sub

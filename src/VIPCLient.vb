@@ -127,7 +127,7 @@ Public Module VIPCLient
         ' The raw response is written to VIPOrders.json in the current working directory, and
         ' ExtractOrders reads it from there into targetFolder.
         File.WriteAllText(fileName, s)
-        Dim files As List(Of String) = extractor.Convert(targetFolder, fileName)
+        extractor.Convert(targetFolder, fileName)
 
         ' The first argument is the selector that was sent, not the URL.
         Return New Response(sel, s)
@@ -155,8 +155,7 @@ Public Module VIPCLient
         Dim statusText As String = info
 
         If minuten > 0 Then
-            Dim deliveryTime As Date = Now
-            deliveryTime = deliveryTime.AddMinutes(minuten)
+            Dim deliveryTime As Date = Now.AddMinutes(minuten)
             obj("confirmedDeliveryTime") = deliveryTime.ToUniversalTime().ToString("yyyy-MM-ddTHH:mm:ssZ")
             statusText = "Dauer " & minuten & " Min."
         End If
@@ -256,7 +255,7 @@ Public Module VIPCLient
         Dim client As WebClient = GetVIPClient()
         Dim id As String = "productsCSV:" + restaurantId
 
-        url = url.Replace("$id", id.ToString)
+        url = url.Replace("$id", id)
         Dim s As String = client.DownloadString(url)
         Dim obj As JObject = JsonConvert.DeserializeObject(s)
 
@@ -271,7 +270,7 @@ Public Module VIPCLient
         Dim client As WebClient = GetVIPClient()
         Dim id As String = "menu:" + restaurantId
 
-        url = url.Replace("$id", id.ToString)
+        url = url.Replace("$id", id)
         Dim s As String = client.DownloadString(url)
         Dim obj As JObject = JsonConvert.DeserializeObject(s)
 
@@ -285,7 +284,7 @@ Public Module VIPCLient
     ''' CSV.
     ''' </summary>
     Public Function GetProductsCSV(restaurantId As String) As JObject
-        Dim r As Response = GetProductsCSV(CStr(restaurantId), Nothing)
+        Dim r As Response = GetProductsCSV(restaurantId, Nothing)
         Dim obj As JObject = JsonConvert.DeserializeObject(r.ResponseText)
         Return obj
     End Function
@@ -316,7 +315,7 @@ Public Module VIPCLient
         Catch ex As Exception
             ' "$id" appears in both "_id" and "id". productsCSV is Base64, so it cannot break the
             ' JSON quoting, but restaurantId is inserted as it stands.
-            s = s.Replace("$id", id.ToString)
+            s = s.Replace("$id", id)
             s = s.Replace("$restaurantId", restaurantId)
             s = s.Replace("$productsCSV", btoa(productsCSV))
         End Try
@@ -391,7 +390,7 @@ Public Module VIPCLient
         Catch ex As Exception
             ' "$id" occurs twice in the template, in "_id" and inside "orderlink", so both get the
             ' restaurant id.
-            s = s.Replace("$id", CStr(restaurantId))
+            s = s.Replace("$id", restaurantId)
             s = s.Replace("$name", FunctionsVars.VarValue("Firma"))
             s = s.Replace("$adresse", FunctionsVars.VarValue("Firma_Adresse"))
             s = s.Replace("$plz", FunctionsVars.VarValue("Firma_PLZ"))
@@ -430,7 +429,7 @@ Public Module VIPCLient
 
             Dim csv As String = Nothing
             ' The CSV is decoded text returned through the ByRef argument.
-            Dim r As Response = VIPCLient.GetProductsCSV(id, csv)
+            VIPCLient.GetProductsCSV(id, csv)
             ImportArtikelCSV.ImportArtikelCSV(csv)
 
             MsgBox("Fertig die Online Daten wurden erfolgreich übernommen!")
